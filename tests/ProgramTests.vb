@@ -64,22 +64,16 @@ Public Class ProgramTests
                              Dim isRed = Function(c As Color) c.R > 150 AndAlso c.G < 100 AndAlso c.B < 100
                              Dim isBlue = Function(c As Color) c.B > 150 AndAlso c.R < 100 AndAlso c.G < 100
                              Dim isGreen = Function(c As Color) c.G > 80 AndAlso c.R < 80 AndAlso c.B < 80
-                             Assert.InRange(TopOfLastLine(shot, isRed), h - cpu * h - 50 - 5, h - cpu * h - 50 + 5)
-                             Assert.InRange(TopOfLastLine(shot, isBlue), h - memory / 3929000 * h - 50 - 3, h - memory / 3929000 * h - 50 + 3)
-                             Assert.InRange(TopOfLastLine(shot, isGreen), h - processes / 100 * h - 50 - 3, h - processes / 100 * h - 50 + 3)
+                             ' The last tick's red line ends on the baseline, always in view, at the rightmost red column.
+                             Dim lastX = Enumerable.Range(0, shot.Width).Last(Function(x) Enumerable.Range(0, shot.Height).Any(Function(y) isRed(shot.GetPixel(x, y))))
+                             Dim top = Function(isColour As Func(Of Color, Boolean)) Enumerable.Range(0, shot.Height).Where(
+                                 Function(y) Enumerable.Range(lastX - 4, 5).Any(Function(x) isColour(shot.GetPixel(x, y)))).DefaultIfEmpty(shot.Height).First()
+                             ' DesenharGrafico's rule; above the panel the CPU spike is cut at its top and a level line is not seen.
+                             Dim at = Function(fraction As Double) h - fraction * h - 50
+                             Dim level = Function(y As Double) If(y < -3, shot.Height, y)
+                             Assert.InRange(top(isRed), Math.Max(0, at(cpu)) - 5, Math.Max(0, at(cpu)) + 5)
+                             Assert.InRange(top(isBlue), level(at(memory / 3929000)) - 3, level(at(memory / 3929000)) + 3)
+                             Assert.InRange(top(isGreen), level(at(processes / 100)) - 3, level(at(processes / 100)) + 3)
                          End Sub)
     End Sub
-
-    ' The highest row of the colour in the rightmost columns that hold it: where the last tick drew.
-    Private Shared Function TopOfLastLine(ByVal shot As Bitmap, ByVal isColour As Func(Of Color, Boolean)) As Integer
-        For x = shot.Width - 1 To 0 Step -1
-            For y = 0 To shot.Height - 1
-                If isColour(shot.GetPixel(x, y)) Then
-                    Return Enumerable.Range(Math.Max(0, x - 2), 3).Min(
-                        Function(c) Enumerable.Range(0, shot.Height).Where(Function(r) isColour(shot.GetPixel(c, r))).DefaultIfEmpty(shot.Height).Min())
-                End If
-            Next
-        Next
-        Return -1
-    End Function
 End Class
