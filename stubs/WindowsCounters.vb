@@ -32,7 +32,7 @@ Public Module WindowsCounters
     End Sub
 
     ' The kernel's committed memory: Committed_AS in /proc/meminfo, given in kB.
-    Public Function CommittedBytes() As Long
+    Private Function CommittedBytes() As Long
         For Each line As String In File.ReadAllLines("/proc/meminfo")
             If line.StartsWith("Committed_AS:") Then
                 Return CLng(line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)(1)) * 1024
@@ -42,7 +42,7 @@ Public Module WindowsCounters
     End Function
 
     ' The number of processes: the numeric entries of /proc.
-    Public Function ProcessCount() As Integer
+    Private Function ProcessCount() As Integer
         Return Directory.GetDirectories("/proc").Count(Function(d) Path.GetFileName(d).All(AddressOf Char.IsDigit))
     End Function
 End Module

@@ -71,9 +71,12 @@ Public Class ProgramTests
                              ' DesenharGrafico's rule; above the panel the CPU spike is cut at its top and a level line is not seen.
                              Dim at = Function(fraction As Double) h - fraction * h - 50
                              Dim level = Function(y As Double) If(y < -3, shot.Height, y)
-                             Assert.InRange(top(isRed), Math.Max(0, at(cpu)) - 5, Math.Max(0, at(cpu)) + 5)
-                             Assert.InRange(top(isBlue), level(at(memory / 3929000)) - 3, level(at(memory / 3929000)) + 3)
-                             Assert.InRange(top(isGreen), level(at(processes / 100)) - 3, level(at(processes / 100)) + 3)
+                             Dim redY = Math.Max(0, at(cpu))
+                             Dim blueY = level(at(memory / 3929000))
+                             Dim greenY = level(at(processes / 100))
+                             Assert.InRange(top(isRed), redY - 5, redY + 5)
+                             Assert.InRange(top(isBlue), blueY - 3, blueY + 3)
+                             Assert.InRange(top(isGreen), greenY - 3, greenY + 3)
                          End Sub)
     End Sub
 End Class
