@@ -9,6 +9,8 @@ Public Class Form1
     Dim m_sngProcsY As Single      'starting y value for procs
     Dim m_sngMemY As Single        'starting y value for memory
     Dim cntr As Integer = 0
+    Dim m_sngMemKB As Single = My.Computer.Info.TotalPhysicalMemory / 1024   'physical memory in KB, the memory scale
+    Dim m_sngMaxProcs As Single = 100     'most processes seen, at least 100, the process scale
 
     Dim penCPU As New Pen(Color.Red, 2)       'line for cpu
     Dim penProcs As New Pen(Color.Green, 3)   'line for processes
@@ -55,20 +57,27 @@ Public Class Form1
         '---------------------------------------------
         Dim sngY As Single
 
-        ' Zero lands 50 px above the panel bottom; e.g. height 296, CPU 0.5 gives y 98.
-        sngY = PainelGrafico.Height
+        ' Zero lands 50 px above the panel bottom and full scale at its top; e.g. height 296, CPU 0.5
+        ' gives y 123.
+        sngY = PainelGrafico.Height - 50
+        ' At the right edge the graph starts again from the left on a cleared panel.
+        If m_sngX + 10 > PainelGrafico.Width Then
+            m_sngX = 0
+            g.Clear(PainelGrafico.BackColor)
+        End If
         ' Each sample starts from the baseline, m_sngY - 50, not from the previous value, so with
         ' the next line it draws a spike.
-        g.DrawLine(penCPU, m_sngX, m_sngY - 50, m_sngX + 10, sngY - (sglCPU * sngY) - 50)
-        g.DrawLine(penCPU, m_sngX + 10, sngY - (sglCPU * sngY) - 50, m_sngX + 10, PainelGrafico.Height - 50)
+        g.DrawLine(penCPU, m_sngX, m_sngY - 50, m_sngX + 10, sngY - (sglCPU * sngY))
+        g.DrawLine(penCPU, m_sngX + 10, sngY - (sglCPU * sngY), m_sngX + 10, PainelGrafico.Height - 50)
 
-        'value 3.929.xxx+ = 95% of memory
-        g.DrawLine(penMem, m_sngX, sngY - (sglMem / 3929000) * sngY - 50, _
-                   m_sngX + 10, sngY - (sglMem / 3929000) * sngY - 50)
-        'max number of processes divided by 100
-        g.DrawLine(penProcs, m_sngX, sngY - (sglProc / 100) * sngY - 50, m_sngX + 10, sngY - (sglProc / 100) * sngY - 50)
+        'scaled to the machine's physical memory
+        g.DrawLine(penMem, m_sngX, sngY - (sglMem / m_sngMemKB) * sngY, _
+                   m_sngX + 10, sngY - (sglMem / m_sngMemKB) * sngY)
+        'scaled to the most processes seen
+        m_sngMaxProcs = Math.Max(m_sngMaxProcs, sglProc)
+        g.DrawLine(penProcs, m_sngX, sngY - (sglProc / m_sngMaxProcs) * sngY, m_sngX + 10, sngY - (sglProc / m_sngMaxProcs) * sngY)
 
-        ' x is never reset, so each tick moves 10 px right.
+        ' Each tick moves 10 px right.
         m_sngX += 10
 
         '----------------------------------------------
