@@ -91,9 +91,12 @@ Public Class ProgramTests
                                      Function(y) Enumerable.Range(after - 4, 5).Any(Function(x) isColour(shot.GetPixel(x, y)))).DefaultIfEmpty(shot.Height).First()
                                  ' DesenharGrafico's rule: zero 50 px above the panel bottom, full scale at its top.
                                  Dim at = Function(fraction As Double) (h - 50) - fraction * (h - 50)
-                                 Assert.InRange(top(isRed), at(cpu) - 5, at(cpu) + 5)
-                                 Assert.InRange(top(isBlue), at(memory / physicalKB) - 3, at(memory / physicalKB) + 3)
-                                 Assert.InRange(top(isGreen), at(processes / Math.Max(100, processes)) - 3, at(processes / Math.Max(100, processes)) + 3)
+                                 Dim redY = at(cpu)
+                                 Dim blueY = at(memory / physicalKB)
+                                 Dim greenY = at(processes / Math.Max(100, processes))
+                                 Assert.InRange(top(isRed), redY - 5, redY + 5)
+                                 Assert.InRange(top(isBlue), blueY - 3, blueY + 3)
+                                 Assert.InRange(top(isGreen), greenY - 3, greenY + 3)
                              End Sub)
         Finally
             sleepers.ForEach(Sub(p) p.Kill())
