@@ -1,5 +1,3 @@
-Imports System.Drawing.Graphics
-
 Public Class Form1
 
     Dim g As Graphics          'display grapichs area
@@ -68,7 +66,7 @@ Public Class Form1
         ' Each sample starts from the baseline, m_sngY - 50, not from the previous value, so with
         ' the next line it draws a spike.
         g.DrawLine(penCPU, m_sngX, m_sngY - 50, m_sngX + 10, sngY - (sglCPU * sngY))
-        g.DrawLine(penCPU, m_sngX + 10, sngY - (sglCPU * sngY), m_sngX + 10, PainelGrafico.Height - 50)
+        g.DrawLine(penCPU, m_sngX + 10, sngY - (sglCPU * sngY), m_sngX + 10, sngY)
 
         'scaled to the machine's physical memory
         g.DrawLine(penMem, m_sngX, sngY - (sglMem / m_sngMemKB) * sngY, _
